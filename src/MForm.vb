@@ -438,15 +438,18 @@ Public Class MForm
                         Dim g As Run() = gs(groupIndex)
                         Dim t As String = getText(g)  '记录第一个run的原始内容
                         ws.Add(t)
+                        g(0).Font.Color = Drawing.Color.Black    '设置颜色为黑色
+                        g(0).Font.Bold = False
+                        g(0).Font.StrikeThrough = False
                         Select Case dx.填写样式
                             ' Blank width is the answer length times the configured count.
                             ' Example: "光合作用" with count 2 gives 8 spaces.
                             Case 0 : g(0).Text = dx.左侧添加 & New String(Chr(32), dx.文字换算为空格数 * t.Length) & dx.右侧添加 : g(0).Font.Underline = Underline.None
                             Case 1 : g(0).Text = New String(Chr(32), dx.文字换算为空格数 * t.Length) : g(0).Font.Underline = Underline.Single
                                 If Not String.IsNullOrEmpty(dx.左侧添加) Then
-                                    ' The added runs are clones of g(0) taken before the resets
-                                    ' below, so they keep g(0)'s bold and strikethrough. Underline
-                                    ' is turned off so only the spaces are underlined.
+                                    ' The added runs are clones of g(0) taken after the resets
+                                    ' above, so they are plain. Underline is turned off so only
+                                    ' the spaces are underlined.
                                     Dim l As Run = addRun(g(0), True)
                                     l.Text = dx.左侧添加 : l.Font.Underline = Underline.None : l.Font.Color = Drawing.Color.Black
                                 End If
@@ -456,9 +459,6 @@ Public Class MForm
                                 End If
                             Case 2 : g(0).Text = dx.左侧添加 & New String("_"c, dx.文字换算为空格数 * t.Length) & dx.右侧添加 : g(0).Font.Underline = Underline.None
                         End Select
-                        g(0).Font.Color = Drawing.Color.Black    '设置颜色为黑色
-                        g(0).Font.Bold = False
-                        g(0).Font.StrikeThrough = False
                         '摧毁第一个以外的run
                         For i = 1 To g.Length - 1
                             ' The other runs of the group are emptied rather than removed, which
