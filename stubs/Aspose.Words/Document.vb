@@ -8,7 +8,6 @@ Imports W = DocumentFormat.OpenXml.Wordprocessing
 
 Public Enum NodeType
     Other
-    Paragraph
     Run
     Table
 End Enum
@@ -202,7 +201,6 @@ Public Class Node
     Public ReadOnly Property NodeType As NodeType
         Get
             If TypeOf Me Is Run Then Return NodeType.Run
-            If TypeOf El Is W.Paragraph Then Return NodeType.Paragraph
             Return If(TypeOf El Is W.Table, NodeType.Table, NodeType.Other)
         End Get
     End Property
