@@ -507,7 +507,7 @@ Public Class MForm
         Else
             ' Without a list label, up to six leading characters ending in one of these delimiters
             ' are taken, e.g. "3、" or "(2)". No match gives an empty number.
-            Return Regex.Match(selfText, "\s*.{1,6}?[.．,:)>，：、】）\]\x20]").Value
+            Return Regex.Match(selfText, "^\s*.{1,6}?[.．,:)>，：、】）\]\x20]").Value
         End If
     End Function
     Private Function get_auto_xh(par As Paragraph) As String

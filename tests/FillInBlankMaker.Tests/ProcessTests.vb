@@ -143,12 +143,13 @@ Public Class ProcessTests
             End With
             Dim numbering = "<w:abstractNum w:abstractNumId=""0""><w:lvl w:ilvl=""0""><w:start w:val=""1""/><w:numFmt w:val=""decimal""/><w:lvlText w:val=""%1.""/></w:lvl></w:abstractNum><w:num w:numId=""1""><w:abstractNumId w:val=""0""/></w:num>"
             Dim out = ProcessDoc(ui, P(R("一、选择题")) & L(1, 0, R("光合作用在"), R("叶绿体", B), R("进行")) & L(1, 0, R("水由"), R("氢和氧", B), R("组成")) &
-                                  P(R("3、水的化学式是"), R("H2O", B)) & P(R("二、填空题")) & P(R("(1)地球绕"), R("太阳", B), R("转")), numbering)
+                                  P(R("3、水的化学式是"), R("H2O", B)) & P(R("二、填空题")) & P(R("(1)地球绕"), R("太阳", B), R("转")) &
+                                  P(R("月球绕着"), R("地球", B), R("转动，不发光")), numbering)
             Dim paras = Read(out, Function(m) m.Document.Body.Elements(Of W.Paragraph)().ToList())
             Dim page = paras.FindIndex(Function(x) x.InnerText = "答案")
-            Assert.Equal({"答案", "", "一、选择题", "1.叶绿体", "2.氢和氧", "3、H2O", "二、填空题", "(1)太阳", ""}, paras.Skip(page).Select(Function(x) x.InnerText))
+            Assert.Equal({"答案", "", "一、选择题", "1.叶绿体", "2.氢和氧", "3、H2O", "二、填空题", "(1)太阳", "地球", ""}, paras.Skip(page).Select(Function(x) x.InnerText))
             Assert.NotNull(paras(page - 1).ParagraphProperties.SectionProperties)
-            Assert.Equal({True, True, True, False, False, False, True, False}, paras.Skip(page).Take(8).Select(Function(x) x.Descendants(Of W.Bold)().Any(Function(b) b.Val Is Nothing OrElse b.Val.Value)))
+            Assert.Equal({True, True, True, False, False, False, True, False, False}, paras.Skip(page).Take(9).Select(Function(x) x.Descendants(Of W.Bold)().Any(Function(b) b.Val Is Nothing OrElse b.Val.Value)))
         End Using
     End Sub
 
