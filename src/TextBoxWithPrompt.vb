@@ -35,4 +35,9 @@ Public Class TextBoxWithPrompt
             SendMessage(Handle, EM_SETCUEBANNER, 0, value)   '' 表现为：输入时清除tip;否则选择不要develop to VB .net 直接使用sendmessage
         End Set
     End Property
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then Me.tinfo.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
 End Class
