@@ -530,8 +530,8 @@ Public Class MForm
 
     ''' <summary>获取一个段落下所有满足要求的连续的run块. [结果可能为空.多个run]</summary>
     Private Function getConsecutiveRun(par As Paragraph, dx As data) As List(Of Run())
-        Dim temp As New List(Of Run())
-        Dim pNode As Node = par.FirstChild, pnodeForDel As Node = Nothing
+        Dim groups As New List(Of Run())
+        Dim pNode As Node = par.FirstChild, nextNode As Node = Nothing
         Dim matchList As New List(Of Run)
         Dim state As matchState = matchState.找左侧
         While pNode IsNot Nothing
@@ -539,29 +539,29 @@ Public Class MForm
                 ' Non-run nodes are skipped without closing the current group, so one blank can
                 ' span them.
                 If pNode.NodeType <> NodeType.Run Then
-                    pnodeForDel = pNode.NextSibling
+                    nextNode = pNode.NextSibling
                     Continue While
                 End If
                 Dim r As Run = pNode
-                Dim _r As Run = passedRun(r, dx, state, pnodeForDel)
+                Dim _r As Run = passedRun(r, dx, state, nextNode)
                 If _r IsNot Nothing Then matchList.Add(_r) : Continue While
 
                 If matchList.Count > 0 Then
                     '结束。保存副本
-                    temp.Add(matchList.ToArray())
+                    groups.Add(matchList.ToArray())
                     matchList.Clear()
                 End If
             Finally
-                ' Every branch sets pnodeForDel before this point. splitMatchRun can point it at a
+                ' Every branch sets nextNode before this point. splitMatchRun can point it at a
                 ' newly inserted clone or at the same run.
-                pNode = pnodeForDel
+                pNode = nextNode
             End Try
         End While
         '匹配继续
         If matchList.Count > 0 Then
-            temp.Add(matchList.ToArray())
+            groups.Add(matchList.ToArray())
         End If
-        Return temp
+        Return groups
     End Function
 
     '过滤符合处理要求的run
