@@ -94,11 +94,11 @@ Public Class MForm
         'options=========================================
         ac.File = ".\config.ini"
         '记录用户的“更多设置”
-        Dim uptions As New List(Of String)
+        Dim options As New List(Of String)
         For i = 0 To moreSet.Items.Count - 1
-            If moreSet.GetItemChecked(i) Then uptions.Add(i.ToString())
+            If moreSet.GetItemChecked(i) Then options.Add(i.ToString())
         Next
-        ac.SetValue("system", "more", String.Join(",", uptions.ToArray()))
+        ac.SetValue("system", "more", String.Join(",", options.ToArray()))
     End Sub
 #End Region
 
