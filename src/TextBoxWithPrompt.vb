@@ -22,13 +22,13 @@ Public Class TextBoxWithPrompt
         End With
     End Sub
 
-    Private bw As String = ""
+    Private _hintText As String = ""
     Public Property HintText As String
         Get
-            Return Me.bw
+            Return Me._hintText
         End Get
         Set(value As String)
-            Me.bw = value
+            Me._hintText = value
             Me.tinfo.SetToolTip(Me, value)  '' 表现为tip
             ' Reading Handle creates the window if needed. wParam 0 hides the banner while
             ' focused; it shows only when the box is empty.
