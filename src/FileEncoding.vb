@@ -58,14 +58,14 @@ Public Class FileEncoding
 
         ' Zero bytes are counted only at even offsets but divided by all taster bytes, so 0.1
         ' means over 20% of the even bytes; e.g. taster 1000 needs more than 100 zeros.
-        If CDbl(count) / taster > importance Then Return Encoding.BigEndianUnicode
+        If count / taster > importance Then Return Encoding.BigEndianUnicode
 
         count = 0
         For i = 1 To taster - 1 Step 2
             If b(i) = &H0 Then count += 1
         Next
 
-        If CDbl(count) / taster > importance Then Return Encoding.Unicode
+        If count / taster > importance Then Return Encoding.Unicode
 
         ' Stopping ten bytes early keeps the longer nine-byte declaration in range.
         For index As Integer = 0 To taster - 10
